@@ -101,7 +101,7 @@ Public Class frmUserManager
     End Sub
 
     Private Sub cmbUser_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbUser.DropDownClosed
-        Dim objDatabase As New clsGarsavoRES.clsDatabase(), rsDatabase As OleDbDataReader
+        Dim objDatabase As New clsGarsavoRES.clsDatabase(), objCommon As New clsGarsavoRES.clsCommon(), rsDatabase As OleDbDataReader
 
         ' Empty text means no user was picked, so no query runs and the form is left as it is.
         If cmbUser.Text <> "" Then
@@ -118,7 +118,7 @@ Public Class frmUserManager
             ' saving.
             giUserID = rsDatabase("userID")
             txtUsername.Text = rsDatabase("userName").ToString
-            txtPassword.Text = rsDatabase("password").ToString
+            txtPassword.Text = objCommon.Common_Decrypt(rsDatabase("password").ToString)
             ' The confirm box is set to the loaded value so an unchanged password passes the match
             ' check in btnSave_Click.
             txtPasswordConfirm.Text = txtPassword.Text
@@ -129,7 +129,7 @@ Public Class frmUserManager
             chkEnabled.Checked = rsDatabase("enabled")
             txtSMTPServer.Text = rsDatabase("smtpServer").ToString
             txtSMTPUsername.Text = rsDatabase("smtpUsername").ToString
-            txtSMTPPassword.Text = rsDatabase("smtpPassword").ToString
+            txtSMTPPassword.Text = objCommon.Common_Decrypt(rsDatabase("smtpPassword").ToString)
             txtSMTPEmailAddress.Text = rsDatabase("smtpEmailAddress").ToString
             txtSMTPPort.Text = rsDatabase("smtpPort").ToString
             chkSMTPUseSSL.Checked = rsDatabase("smtpUseSSL")

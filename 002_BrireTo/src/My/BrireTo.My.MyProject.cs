@@ -27,4 +27,31 @@ namespace BrireTo.My {
                 base() {
         }
     }
+
+    /// <summary>
+    /// My gives the project's Computer and Application.
+    /// </summary>
+    [global::Microsoft.VisualBasic.HideModuleNameAttribute()]
+    [global::System.CodeDom.Compiler.GeneratedCodeAttribute("MyTemplate", "8.0.0.0")]
+    [global::Microsoft.VisualBasic.CompilerServices.StandardModuleAttribute()]
+    internal sealed class MyProject {
+        
+        private static readonly MyComputer computer = new MyComputer();
+        
+        private static readonly MyApplication application = new MyApplication();
+        
+        [global::System.ComponentModel.Design.HelpKeywordAttribute("My.Computer")]
+        internal static MyComputer Computer {
+            get {
+                return computer;
+            }
+        }
+        
+        [global::System.ComponentModel.Design.HelpKeywordAttribute("My.Application")]
+        internal static MyApplication Application {
+            get {
+                return application;
+            }
+        }
+    }
 }
