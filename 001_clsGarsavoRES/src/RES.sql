@@ -1,12 +1,13 @@
 -- The RES database (SQLite; the Jet replacement in stubs/OleDb reads it): sqlite3 RES.mdb < RES.sql
+-- Names compare and sort without regard to case, as in Access.
 CREATE TABLE UserGroups (
     userGroupID INTEGER PRIMARY KEY AUTOINCREMENT,
-    userGroupDesc TEXT NOT NULL,
+    userGroupDesc TEXT NOT NULL COLLATE NOCASE,
     permissionStr TEXT NOT NULL DEFAULT '0'
 );
 CREATE TABLE Users (
     userID INTEGER PRIMARY KEY AUTOINCREMENT,
-    userName TEXT NOT NULL,
+    userName TEXT NOT NULL COLLATE NOCASE,
     userGroupID INTEGER NOT NULL REFERENCES UserGroups(userGroupID),
     password TEXT NOT NULL DEFAULT '',
     enabled INTEGER NOT NULL DEFAULT 0,
