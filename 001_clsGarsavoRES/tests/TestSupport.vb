@@ -18,9 +18,11 @@ Public Class Dialogs
     Private ReadOnly answers As Queue(Of Action(Of Form))
     Private ReadOnly timer As New Timer With {.Interval = 50}
     Private lastForm As Form
+    Private ReadOnly iExpected As Integer
 
     Public Sub New(ByVal ParamArray answers() As Action(Of Form))
         Me.answers = New Queue(Of Action(Of Form))(answers)
+        iExpected = answers.Length
         AddHandler timer.Tick, AddressOf Answer
         timer.Start()
     End Sub
@@ -32,16 +34,17 @@ Public Class Dialogs
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(form) form.Modal AndAlso form.Visible)
-        If top Is Nothing OrElse top Is lastForm OrElse answers.Count = 0 Then Return
+        If top Is Nothing OrElse top Is lastForm Then Return
         lastForm = top
         Dim message As FieldInfo = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Shown.Add(If(message Is Nothing, top.Text, CStr(message.GetValue(top))))
-        top.BeginInvoke(answers.Dequeue(), top)
+        ' A dialog beyond the answers given is cancelled, and the test fails when it ends.
+        top.BeginInvoke(If(answers.Count = 0, Reply(DialogResult.Cancel), answers.Dequeue()), top)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Dispose()
-        Assert.Empty(answers)
+        Assert.Equal(iExpected, Shown.Count)
     End Sub
 End Class
 
