@@ -74,11 +74,12 @@ namespace System.Data.OleDb
         private static string ToSqliteSql(string sql)
         {
             string[] parts = sql.Split('\'');
+            bool update = Regex.IsMatch(sql, @"^\s*UPDATE\b", RegexOptions.IgnoreCase);
             for (int i = 0; i < parts.Length; i += 2)
             {
                 parts[i] = Regex.Replace(parts[i], @"#(\d{4})/(\d{1,2})/(\d{1,2})#",
                     m => string.Format("'{0}-{1:00}-{2:00}'", m.Groups[1].Value, int.Parse(m.Groups[2].Value), int.Parse(m.Groups[3].Value)));
-                if (Regex.IsMatch(sql, @"^\s*UPDATE\b", RegexOptions.IgnoreCase))
+                if (update)
                     parts[i] = Regex.Replace(parts[i], @"(\bSET\s+|,\s*)\w+\.(\w+\s*=)", "$1$2", RegexOptions.IgnoreCase);
             }
             return string.Join("'", parts);
