@@ -67,10 +67,10 @@ Imports Microsoft.VisualBasic.DateAndTime
             & "sourceModuleName, exceptionMessage, emailed, userID, computerName, logDtm) " _
              & " VALUES('" _
             & piErrorNumber.ToString _
-            & "', '" & Replace(psAdditionalMessage.ToString, "'", "''") _
+            & "', '" & Replace(psAdditionalMessage, "'", "''") _
             & "', " & piCodeLineNo.ToString _
-            & ", '" & Replace(psSourceModuleName.ToString, "'", "''") _
-            & "', '" & RemoveApostrophes(psExceptionMessage.ToString) _
+            & ", '" & Replace(psSourceModuleName, "'", "''") _
+            & "', '" & RemoveApostrophes(psExceptionMessage) _
             & "', " & bEmailed.ToString _
             & ", " & piUserID.ToString _
             & ", '" & Replace(psComputerName, "'", "''") _
@@ -94,7 +94,7 @@ Imports Microsoft.VisualBasic.DateAndTime
         Dim sStringToReturn As String = ""
 
         Dim i As Integer
-        For i = 0 To psStringToClear.Length - 1
+        For i = 0 To Len(psStringToClear) - 1
             If psStringToClear.Substring(i, 1) <> "'" Then
                 sStringToReturn = sStringToReturn & psStringToClear.Substring(i, 1)
             End If

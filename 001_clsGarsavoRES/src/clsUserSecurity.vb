@@ -141,10 +141,11 @@ Imports System
             "FROM UserGroups INNER JOIN Users ON Users.userGroupID = UserGroups.userGroupID " & _
             "WHERE Users.userName = '" & Replace(psUserName, "'", "''") & "'", psDBPath)
 
-        'return the char at piPermisisonNo {1/0}
+        'return the char at piPermisisonNo {1/0}; no row or a shorter string is not permitted
 
-        odrUser.Read()
-        bPermitted = (odrUser.Item("permissionStr").ToString.Substring(piPermissionNo, 1) = "1")
+        If odrUser.Read() Then
+            bPermitted = (Mid(odrUser.Item("permissionStr").ToString, piPermissionNo + 1, 1) = "1")
+        End If
 
         odrUser.Close()
 

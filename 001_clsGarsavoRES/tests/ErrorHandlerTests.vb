@@ -25,6 +25,10 @@ Public Class ErrorHandlerTests
         Assert.Equal(1L, ReadValue(sDBPath, "SELECT COUNT(*) AS n FROM ErrorLog", "n"))
         Assert.Equal("Bob's file|Dont know|PC'1|0|" & Date.Today.ToString("yyyy-MM-dd"), ReadValue(sDBPath, _
             "SELECT additionalMessage || '|' || exceptionMessage || '|' || computerName || '|' || emailed || '|' || logDtm AS r FROM ErrorLog", "r"))
+
+        ' The messages may be missing, as ErrorHandler_BuildErrorMessage allows.
+        Assert.True(New clsGarsavoRES.clsEventLog().EventLog_WriteErrorLog(6, Nothing, 0, Nothing, Nothing, False, 1, "PC1", sDBPath))
+        Assert.Equal(2L, ReadValue(sDBPath, "SELECT COUNT(*) AS n FROM ErrorLog", "n"))
     End Sub
 
     <Theory>

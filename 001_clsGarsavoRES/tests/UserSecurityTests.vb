@@ -43,6 +43,7 @@ Public Class UserSecurityTests
     <Theory>
     <InlineData("admin", True)>
     <InlineData("clerk", False)>
+    <InlineData("nobody", False)>
     Public Sub ValidateUserPermission_ReadsThePositionInTheGroupsPermissionString(ByVal sUserName As String, ByVal bPermitted As Boolean)
         Assert.Equal(bPermitted, clsUserSecurity.UserSecurity_ValidateUserPermission(sUserName, 0, sDBPath))
     End Sub
