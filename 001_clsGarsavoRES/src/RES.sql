@@ -15,7 +15,7 @@ CREATE TABLE Users (
     smtpUsername TEXT NOT NULL DEFAULT '',
     smtpPassword TEXT NOT NULL DEFAULT '',
     smtpEmailAddress TEXT NOT NULL DEFAULT '',
-    smtpPort INTEGER NOT NULL DEFAULT 110,
+    smtpPort INTEGER NOT NULL DEFAULT 25,
     smtpUseSSL INTEGER NOT NULL DEFAULT 0
 );
 CREATE TABLE ErrorLibrary (

@@ -109,7 +109,7 @@ Public Class frmUserManager
                                                                     "Users.userID, Users.userName, Users.password, Users.enabled, UserGroups.userGroupDesc, " & _
                                                                     "     Users.smtpServer, Users.smtpUsername, Users.smtpPassword, Users.smtpEmailAddress, " & _
                                                                     "     Users.smtpPort, Users.smtpUseSSL " & _
-                                                                    "FROM        Users INNER JOIN " & _
+                                                                    "FROM        Users LEFT JOIN " & _
                                                                     " UserGroups ON UserGroups.userGroupID = Users.userGroupID " & _
                                                                     "WHERE       Users.userName = '" & cmbUser.Text.Replace("'", "''") & "'", gsDBPath)
 
@@ -123,8 +123,8 @@ Public Class frmUserManager
             ' check in btnSave_Click.
             txtPasswordConfirm.Text = txtPassword.Text
             ' The index comes from cmbUGUserGroup and is used on cmbUserGroup, which is valid only
-            ' while both lists hold the same items in the same order. A missing name gives -1 and
-            ' clears the selection.
+            ' while both lists hold the same items in the same order. A missing name (the user's
+            ' group was deleted) gives -1 and clears the selection.
             cmbUserGroup.SelectedIndex = cmbUGUserGroup.Items.IndexOf(rsDatabase("userGroupDesc").ToString)
             chkEnabled.Checked = rsDatabase("enabled")
             txtSMTPServer.Text = rsDatabase("smtpServer").ToString
@@ -226,18 +226,21 @@ Public Class frmUserManager
                 ' 1) Get the id for the user group
                 rsDatabase = objDatabase.Database_GetData_ReturnRows("SELECT userGroupID FROM UserGroups WHERE userGroupDesc = '" & cmbUserGroup.Text.Replace("'", "''") & "'", gsDBPath)
                 ' If no group is selected, no row matches, so reading userGroupID throws and the
-                ' Catch below reports the error; nothing is saved.
+                ' Catch below reports the error once the reader is closed; nothing is saved.
                 rsDatabase.Read()
-                iUserGroupID = rsDatabase("userGroupID")
-                rsDatabase.Close()
+                Try
+                    iUserGroupID = rsDatabase("userGroupID")
+                Finally
+                    rsDatabase.Close()
+                End Try
 
                 ' 2) Build the smtp values
                 bOK = False
                 sSMTPPort = txtSMTPPort.Text
-                ' An empty port defaults to 110. CInt then normalises the text, e.g. " 0587 "
-                ' becomes "587" and "25.6" becomes "26". Non-numeric text throws before any SQL
-                ' runs.
-                If sSMTPPort = "" Then sSMTPPort = "110"
+                ' An empty port defaults to 25, the SMTP port. CInt then normalises the text, e.g.
+                ' " 0587 " becomes "587" and "25.6" becomes "26". Non-numeric text throws before any
+                ' SQL runs.
+                If sSMTPPort = "" Then sSMTPPort = "25"
                 sSMTPPort = CInt(sSMTPPort).ToString
 
                 ' Flags are written as numeric 1/0 literals, not quoted strings.
@@ -298,8 +301,6 @@ Public Class frmUserManager
                             "WHERE        Users.userID = " & giUserID.ToString, gsDBPath)
                 Else
                     ' Insert
-                    InputBox("", "", "INSERT INTO Users([userName], [userGroupID], [password], [enabled], [smtpServer], [smtpUsername], [smtpPassword], [smtpEmailAddress], [smtpPort], [smtpUseSSL]) " & _
-                             "VALUES('" & txtUsername.Text.Replace("'", "''") & "', " & iUserGroupID.ToString & ", '" & objCommon.Common_Encrypt(txtPassword.Text) & "', " & sEnabled & ", " & sSMTPServer & ", " & sSMTPUsername & ", " & sSMTPPassword & ", " & sSMTPEmailAddress & ", " & sSMTPPort & ", " & sSMTPUseSSL & ")")
                     bOK = objDatabase.Database_ExecuteCommand("INSERT INTO Users([userName], [userGroupID], [password], [enabled], [smtpServer], [smtpUsername], [smtpPassword], [smtpEmailAddress], [smtpPort], [smtpUseSSL]) " & _
                                     "VALUES('" & txtUsername.Text.Replace("'", "''") & "', " & iUserGroupID.ToString & ", '" & objCommon.Common_Encrypt(txtPassword.Text) & "', " & sEnabled & ", " & sSMTPServer & ", " & sSMTPUsername & ", " & sSMTPPassword & ", " & sSMTPEmailAddress & ", " & sSMTPPort & ", " & sSMTPUseSSL & ")", gsDBPath)
                 End If

@@ -112,7 +112,7 @@ Public Class UserManagerTests
     Public Sub Users_AreInsertedLoadedRenamedAndDeleted()
         RunProgram(Sub()
             Dim frmMain As frmUserManager = Start(LogIn("admin", "admin"))
-            Dim saved As New Dialogs(Dialogs.Reply(DialogResult.OK), Dialogs.Reply(DialogResult.OK))
+            Dim saved As New Dialogs(Dialogs.Reply(DialogResult.OK))
 
             frmMain.btnNew.PerformClick()
             frmMain.txtUsername.Text = "O'Hara"
@@ -125,8 +125,8 @@ Public Class UserManagerTests
             Using saved
                 frmMain.btnSave.PerformClick()
             End Using
-            Assert.Equal("User details saved.", saved.Shown(1))
-            Assert.Equal(110L, ReadValue(sDBPath, "SELECT smtpPort FROM Users WHERE userName = 'O''Hara'", "smtpPort"))
+            Assert.Equal("User details saved.", saved.Shown.Single())
+            Assert.Equal(25L, ReadValue(sDBPath, "SELECT smtpPort FROM Users WHERE userName = 'O''Hara'", "smtpPort"))
             Assert.Equal(clsCommon.Common_Encrypt("pw1"), ReadValue(sDBPath, "SELECT password FROM Users WHERE userName = 'O''Hara'", "password"))
 
             Pick(frmMain.cmbUser, "O'Hara")
@@ -146,6 +146,22 @@ Public Class UserManagerTests
                 Assert.Equal("User deleted.", deleted.Shown(1))
             End Using
             Assert.Null(ReadValue(sDBPath, "SELECT userID FROM Users WHERE userID = 3", "userID"))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Users_WhoseGroupWasDeletedStillLoad()
+        RunProgram(Sub()
+            Dim frmMain As frmUserManager = Start(LogIn("admin", "admin"))
+            frmMain.tabUserManager.SelectedTab = frmMain.TabPage2
+
+            Pick(frmMain.cmbUGUserGroup, "Clerks")
+            Using New Dialogs(Dialogs.Reply(DialogResult.Yes), Dialogs.Reply(DialogResult.OK))
+                frmMain.btnUGDelete.PerformClick()
+            End Using
+            Pick(frmMain.cmbUser, "clerk")
+            Assert.Equal("clerk", frmMain.txtUsername.Text)
+            Assert.Equal(-1, frmMain.cmbUserGroup.SelectedIndex)
         End Sub)
     End Sub
 
