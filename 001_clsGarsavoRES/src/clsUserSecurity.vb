@@ -25,16 +25,15 @@ Imports System
         '              login or once the password needs to be changed.
         ' Parmaters  : psUserName - user's name to check
         '             psPassword - user's password to check
-        ' Returns    : piResultsCount -  the resolved User ID
+        ' Returns    : iUserID -  the resolved User ID
         ' Modification history:
         ' 30/03/10  Set a standard on equality checks
         '
         '====================================================================================
         Dim odrUser As OleDb.OleDbDataReader
         Dim bFound As Boolean
-        Dim piResultsCount As Integer = 0
+        Dim iUserID As Integer = 0
         Dim clsDatabase As New clsDatabase
-        Dim clsCommon As New clsCommon
 
         'check that a user account exists for the username
         odrUser = clsDatabase.Database_GetData_ReturnRows( _
@@ -56,7 +55,7 @@ Imports System
                         & "for assistance.", "User Credentials")
                 Else
                     'account is enabled and credentials match therefore get the userID
-                    piResultsCount = CInt(odrUser.Item("userID"))
+                    iUserID = CInt(odrUser.Item("userID"))
                 End If
             Else
                 System.Windows.Forms.MessageBox.Show( _
@@ -71,7 +70,7 @@ Imports System
         odrUser.Close()
 
         'return the userID
-        Return piResultsCount
+        Return iUserID
     End Function
     Public Function UserSecurity_ValidateUser(ByVal psUsername As String, _
     ByVal psDBPath As String) As Integer
@@ -84,15 +83,14 @@ Imports System
         '              selected from within the admin module, excluding logins
         ' Parmaters  : psUsername - the users username
         '              psDBPath - the path to the DB
-        ' Returns    : piResultsCount -  the resolved User ID
+        ' Returns    : iUserID -  the resolved User ID
         ' Modification history:
         '
         '====================================================================================
         Dim odrUser As OleDb.OleDbDataReader
         Dim bCredentialsCheck As Boolean
-        Dim piResultsCount As Integer = 0
+        Dim iUserID As Integer = 0
         Dim clsDatabase As New clsDatabase
-        Dim clsCommon As New clsCommon
 
         'check that a user account exists for the username
         odrUser = clsDatabase.Database_GetData_ReturnRows( _
@@ -103,7 +101,7 @@ Imports System
         bCredentialsCheck = odrUser.HasRows
         If (bCredentialsCheck = True) Then
             odrUser.Read()
-            piResultsCount = CInt(odrUser.Item("userID"))
+            iUserID = CInt(odrUser.Item("userID"))
         Else 'user account for the username does not exist
             System.Windows.Forms.MessageBox.Show("USER CREDENTIALS: The specified user name does not exist.  Please contact your " _
                 & "system administrator for assistance.", "User Credentials")
@@ -112,7 +110,7 @@ Imports System
         odrUser.Close()
 
         'return the userID
-        Return piResultsCount
+        Return iUserID
 
     End Function
     Public Function UserSecurity_ValidateUserPermission(ByVal psUserName As String, _
