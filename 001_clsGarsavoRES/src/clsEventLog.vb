@@ -48,7 +48,6 @@ Imports Microsoft.VisualBasic.DateAndTime
         '====================================================================================
 
         'declarations and defaults
-        Dim oleCom As New OleDb.OleDbCommand
         Dim clsDatabase As clsDatabase
         Dim bEmailed As Boolean
 

@@ -41,8 +41,6 @@ namespace System.Data.OleDb
         private readonly string commandText;
         private readonly OleDbConnection connection;
 
-        public OleDbCommand() { }
-
         public OleDbCommand(string cmdText, OleDbConnection connection)
         {
             commandText = cmdText;
