@@ -44,16 +44,16 @@ Public Function ErrorHandler_BuildErrorMessage(ByVal piErrorNumber As Integer, B
 ' 30/03/10  Set a standard on equality checks
 '====================================================================================
 
-    Dim psErrorMessage As String = ""
+    Dim sAdditional As String = ""
     Dim sLineNumber As String
     Dim sSourceModule As String
     Dim sException As String
     Dim bExtra As Boolean
-    Dim extrArray(7) As String
+    Dim sMessageParts(7) As String
 
     bExtra = (psAdditionalMessage <> Nothing) And (psAdditionalMessage <> " ")
     If bExtra = True Then
-        psErrorMessage = "  " & psAdditionalMessage
+        sAdditional = "  " & psAdditionalMessage
     End If
 
     'get the line number
@@ -78,15 +78,15 @@ Public Function ErrorHandler_BuildErrorMessage(ByVal piErrorNumber As Integer, B
     End If
 
     'build the error string
-    extrArray(0) = ErrorHandler_GetErrorDescription(piErrorNumber, psDBPath)
-    extrArray(1) = psErrorMessage
-    extrArray(2) = sLineNumber
-    extrArray(3) = sSourceModule
-    extrArray(4) = sException
-    extrArray(5) = "  (Error number "
-    extrArray(6) = piErrorNumber.ToString
-    extrArray(7) = ")."
-    ErrorHandler_BuildErrorMessage = String.Concat(extrArray)
+    sMessageParts(0) = ErrorHandler_GetErrorDescription(piErrorNumber, psDBPath)
+    sMessageParts(1) = sAdditional
+    sMessageParts(2) = sLineNumber
+    sMessageParts(3) = sSourceModule
+    sMessageParts(4) = sException
+    sMessageParts(5) = "  (Error number "
+    sMessageParts(6) = piErrorNumber.ToString
+    sMessageParts(7) = ")."
+    ErrorHandler_BuildErrorMessage = String.Concat(sMessageParts)
 
 End Function
 '====================================================================================
@@ -101,11 +101,11 @@ Public Function ErrorHandler_GetErrorDescription(ByVal piErrorNumber As Integer,
 '              related to it from the db.
 ' Parameters :  piErrorNumber - the error number to look for
 '               psDBPath - the path to the db
-' Returns    :  psErrorDescription - the normal error message
+' Returns    :  sErrorDescription - the normal error message
 '====================================================================================
 
     Dim odrErrors As OleDb.OleDbDataReader
-    Dim psErrorDescription As String = Nothing
+    Dim sErrorDescription As String = Nothing
     Dim clsDatabase As New clsDatabase
 
     'open the error table
@@ -113,12 +113,12 @@ Public Function ErrorHandler_GetErrorDescription(ByVal piErrorNumber As Integer,
     " SELECT errorDesc FROM ErrorLibrary WHERE errorNo = " & piErrorNumber.ToString, psDBPath)
     If (odrErrors.HasRows = True) Then
         odrErrors.Read()
-        psErrorDescription = odrErrors.Item("errorDesc").ToString
+        sErrorDescription = odrErrors.Item("errorDesc").ToString
     End If
     odrErrors.Close()
 
     'return the error message
-    ErrorHandler_GetErrorDescription = psErrorDescription
+    ErrorHandler_GetErrorDescription = sErrorDescription
 End Function
 
 '====================================================================================
