@@ -149,7 +149,7 @@ Public Class frmUserManager
             txtUGUserGroup.Text = rsDatabase("userGroupDesc")
             ' Position 0 of permissionStr is the User Management flag, as written by
             ' BuildPermissionStr. The value must have at least one character for Substring(0, 1).
-            chkUGUserManager.Checked = IIf(rsDatabase("permissionStr").ToString.Substring(0, 1) = "1", True, False)
+            chkUGUserManager.Checked = (rsDatabase("permissionStr").ToString.Substring(0, 1) = "1")
 
             rsDatabase.Close()
         End If
