@@ -2,7 +2,7 @@ using System.IO;
 using BrireTo;
 using Xunit;
 
-// No dongle is ever presented here: each job answers with its refusal.
+// No dongle is ever presented here: each call answers with its refusal.
 public class RegistrationEngineTests
 {
     private const string NoDongle = "No Garsavo Security Dongle is plugged in to your computer.  (Error code 1)";
